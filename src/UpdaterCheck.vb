@@ -1,0 +1,85 @@
+Option Strict On
+Imports System.IO
+Imports RJH.Utils
+Public Class UpdaterCheck
+    Public Event OnProgressChanged(ByVal bytesRead As Integer, ByVal totalBytes As Integer)
+    Public Event OnDownloadComplete(ByVal File As String)
+    Private WithEvents _dl As WebDownload.DownloadThread
+
+    Private _sProductCode As String
+    Private sFile As String
+    Private _sDir As String = System.Environment.GetEnvironmentVariable("TEMP")
+    Private oService As New Plexus.Update.UpdateOnline
+
+
+    Public Function CheckForUpdate() As Boolean
+        Dim w As Integer
+
+        oService.ProductCode = _sProductCode
+        w = oService.CheckForUpdate()
+
+        If w > 0 Then
+            Return True
+        Else
+            Return False
+        End If
+    End Function
+
+    Public Function CheckForMessage(ByVal RegistryValue As String) As Boolean
+        Dim w As Integer
+        Dim rv() As String
+
+        CheckForMessage = False
+        oService.ProductCode = _sProductCode
+        w = oService.CheckForMessages()
+
+        If w > 0 Then
+            If RegistryValue = Nothing Then RegistryValue = "tupd 01/01/2006 0"
+            rv = RegistryValue.Split(New Char() {CType(" ", Char)})
+            Dim av() As String = oService.UpdateTitle(0).Split(New Char() {CType(" ", Char)})
+            Dim ci As New System.Globalization.CultureInfo("en-CA")
+            If Convert.ToDateTime(rv(1), ci) < Convert.ToDateTime(av(1), ci) Then
+                CheckForMessage = True
+            Else
+                If Convert.ToDateTime(rv(1)) = Convert.ToDateTime(av(1)) Then
+                    If Convert.ToInt32(rv(2)) < Convert.ToInt32(av(2)) Then
+                        CheckForMessage = True
+                    End If
+                End If
+            End If
+            Return CheckForMessage
+        Else
+
+            Return CheckForMessage
+        End If
+    End Function
+
+    Public Function MessageTitle() As String
+        Dim av As String
+        av = oService.UpdateTitle(0)
+        Return av
+    End Function
+
+
+    Public Property ProductCode() As String
+
+        Get
+            Return _sProductCode
+        End Get
+
+        Set(ByVal Value As String)
+            _sProductCode = Value
+        End Set
+    End Property
+
+    Private Sub dl_CompleteCallback(ByVal dataDownloaded() As Byte) Handles _dl.CompleteCallback
+        Dim fs As New FileStream(_sDir & Path.DirectorySeparatorChar & sFile, FileMode.Create)
+        fs.Write(dataDownloaded, 0, dataDownloaded.Length)
+        fs.Close()
+        RaiseEvent OnDownloadComplete(_sDir & Path.DirectorySeparatorChar & sFile)
+    End Sub
+
+    Private Sub dl_ProgressCallback(ByVal bytesRead As Integer, ByVal totalBytes As Integer) Handles _dl.ProgressCallback
+        RaiseEvent OnProgressChanged(bytesRead, totalBytes)
+    End Sub
+End Class

@@ -1,0 +1,15 @@
+Public Class frmDownload
+
+    Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
+    Private Sub frmDownload_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Runs when the form loads, before it is first displayed.
+        oUpdateCheck.DownloadTUPD()
+    End Sub
+End Class
