@@ -51,9 +51,9 @@ Module General
         On Error GoTo ErrorHandler
 
         basePath = Application.StartupPath
-        Dim sEndPath As String = "\CONFIG"
+        Dim sEndPath As String = strDirSep & "CONFIG"
 
-        If Right(UCase(basePath), Len(sEndPath)) <> sEndPath Then
+        If Strings.Right(UCase(basePath), Len(sEndPath)) <> sEndPath Then
             ' The raise jumps to ErrorHandler, whose Resume Next lands on End. The message is
             ' shown and then the program stops. The folder test ignores case.
             Err.Raise(vbObjectError + 999, clsLanguageInterface.GetListItem("fec5bac2-e997-4b1e-826a-86a661537460"), clsLanguageInterface.GetListItem("32a413b0-fcee-4876-a781-e75676410832"))

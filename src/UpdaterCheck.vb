@@ -72,6 +72,13 @@ Public Class UpdaterCheck
         End Set
     End Property
 
+    Public Sub DownloadTUPD()
+        sFile = Path.GetFileName(New Uri(oService.UpdateFile(0)).LocalPath)
+        _dl = New WebDownload.DownloadThread
+        _dl.DownloadUrl = oService.UpdateFile(0)
+        _dl.Start()
+    End Sub
+
     Private Sub dl_CompleteCallback(ByVal dataDownloaded() As Byte) Handles _dl.CompleteCallback
         Dim fs As New FileStream(_sDir & Path.DirectorySeparatorChar & sFile, FileMode.Create)
         fs.Write(dataDownloaded, 0, dataDownloaded.Length)

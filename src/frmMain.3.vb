@@ -263,13 +263,13 @@ Partial Public Class frmMain
 
         ' first load up the status messages from the language engine
         sStatus(0) = clsLanguageInterface.GetListItem("b8732403-744c-4726-9ba8-934d015a3cb1") 'Unknown
-        sStatus(1) = clsLanguageInterface.GetListItem("de7af539-0b60-4ed0-9841-6a48516e77d7") 'Paused
+        sStatus(1) = clsLanguageInterface.GetListItem("731e3471-6465-4e1e-9261-6fe2ee34ccea") 'Stopped
         sStatus(2) = clsLanguageInterface.GetListItem("2516cf3e-e93c-4a4a-b999-41aac7e6cf91") 'Starting ...
         sStatus(3) = clsLanguageInterface.GetListItem("e63edc4a-57c2-4d85-990a-6f7585af6e73") 'Stopping ...
         sStatus(4) = clsLanguageInterface.GetListItem("2a697dea-58c4-46b1-9835-befe01a02d4f") 'Running
-        sStatus(5) = clsLanguageInterface.GetListItem("731e3471-6465-4e1e-9261-6fe2ee34ccea") 'Stopped
+        sStatus(5) = clsLanguageInterface.GetListItem("38e17c08-d3c9-4737-8d37-a89d1a6d32ad") 'Resuming ...
         sStatus(6) = clsLanguageInterface.GetListItem("7294cb6c-4601-4763-8b15-11cfcf936f14") 'Pausing ...
-        sStatus(7) = clsLanguageInterface.GetListItem("38e17c08-d3c9-4737-8d37-a89d1a6d32ad") 'Resuming ...
+        sStatus(7) = clsLanguageInterface.GetListItem("de7af539-0b60-4ed0-9841-6a48516e77d7") 'Paused
 
         ' code to get an idea of the systems status
         Apache2Status = Apache2ServiceStatus()

@@ -82,7 +82,7 @@ Partial Public Class frmMain
     Public WithEvents cmdBrowse As Button
     Public WithEvents txtFileName As TextBox
     Public WithEvents frmUpdates As GroupBox
-    Public WithEvents timer1 As Timer
+    Public WithEvents timer1 As System.Windows.Forms.Timer
     Public WithEvents cmdExit As Button
     Public WithEvents cmdPortSet As Button
     Public WithEvents txtPort As TextBox

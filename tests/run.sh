@@ -1,0 +1,18 @@
+#!/usr/bin/env bash
+# Builds everything and runs the tests with mono under Xvfb, from a sample base folder laid out
+# as the start command lays it (<base>/CONFIG holds the program, the tests and the runner).
+set -o pipefail
+cd "$(dirname "$0")/.."
+dotnet build tests/CymeVio.Tests.vbproj -nologo -v q || exit 1
+T=$(mktemp -d)
+mkdir -p "$T/base/CONFIG"
+cp -r stubs/bundle/. "$T/base/"
+cp -r tests/bin/Debug/net48/. "$T/base/CONFIG/"
+cp -r ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/. "$T/base/CONFIG/"
+export TEMP=$T MONO_IOMAP=all SERVICES_DIR=$T/services
+xvfb-run -a mono "$T/base/CONFIG/xunit.console.exe" "$T/base/CONFIG/CymeVio.Tests.dll" -noappdomain -noshadow | tee "$T/out"
+rc=$?
+line=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+' "$T/out" | tail -1)
+total=$(echo "$line" | sed -E 's/Total: ([0-9]+).*/\1/'); failed=$(echo "$line" | sed -E 's/.*Failed: ([0-9]+)/\1/')
+echo "$((total - failed)) passed, ${failed:-0} failed"
+[ -n "$line" ] && exit $rc || exit 1
