@@ -81,6 +81,7 @@ Partial Public Class frmMain
         Updates.CheckFile(txtFileName.Text, Updates.UpgradeType.Manual, "")
         bBusy = False
         AddServerVerionPanel()
+        UpdateVersionPanel(clsLanguageInterface.GetListItem("3005babf-3f10-4413-a493-f8b73323bb50") & " " & thisVersionAndBuild)
         timer1.Start()
     End Sub
 
@@ -479,6 +480,8 @@ Partial Public Class frmMain
             Exit Sub
         End If
         WriteRegistryData()
+        ' Mono's Application.Exit raises this event again, so the handler is removed first.
+        RemoveHandler Me.Closing, AddressOf frmMain_Closing
         Application.Exit()
     End Sub
 

@@ -41,7 +41,7 @@ Public Module App
                                       Do Until done
                                           For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                                               If f.GetType().Name = "MessageBoxForm" Then
-                                                  text = f.Controls.Cast(Of Control)().Select(Function(c) c.Text).FirstOrDefault(Function(t) t.Length > 0)
+                                                  text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
                                                   f.BeginInvoke(Sub() f.DialogResult = answer)
                                                   Return
                                               End If

@@ -10,7 +10,7 @@ cp -r stubs/bundle/. "$T/base/"
 cp -r tests/bin/Debug/net48/. "$T/base/CONFIG/"
 cp -r ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/. "$T/base/CONFIG/"
 export TEMP=$T MONO_IOMAP=all SERVICES_DIR=$T/services
-xvfb-run -a mono "$T/base/CONFIG/xunit.console.exe" "$T/base/CONFIG/CymeVio.Tests.dll" -noappdomain -noshadow | tee "$T/out"
+xvfb-run -a mono "$T/base/CONFIG/xunit.console.exe" "$T/base/CONFIG/CymeVio.Tests.dll" -noappdomain -noshadow "$@" | tee "$T/out"
 rc=$?
 line=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+' "$T/out" | tail -1)
 total=$(echo "$line" | sed -E 's/Total: ([0-9]+).*/\1/'); failed=$(echo "$line" | sed -E 's/.*Failed: ([0-9]+)/\1/')
