@@ -8,6 +8,8 @@ Module mShell
         Try
             Dim psiEXE As New Process            'Create the process object
 
+            ' Mono here finds xdg-open for a URL but never runs it, so xdg-open is started itself.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then psiEXE.StartInfo.Arguments = """" & URL & """" : URL = "xdg-open"
             psiEXE.StartInfo.FileName = URL      'Set its path here
 
             psiEXE.StartInfo.WindowStyle = ProcessWindowStyle.Normal 'Show window normally

@@ -22,8 +22,10 @@ Public Class ServiceTests
     End Sub
 
     Private Shared Sub Tick()
-        Threading.Thread.Sleep(1100)
-        Application.DoEvents()
+        For i As Integer = 1 To 15
+            Threading.Thread.Sleep(100)
+            Application.DoEvents()
+        Next
     End Sub
 
     <Fact>
