@@ -54,10 +54,11 @@ Module General
         Dim sEndPath As String = strDirSep & "CONFIG"
 
         If Strings.Right(UCase(basePath), Len(sEndPath)) <> sEndPath Then
-            ' The raise jumps to ErrorHandler, whose Resume Next lands on End. The message is
+            ' The raise jumps to ErrorHandler, whose Resume Next lands on Environment.Exit (this compiler's
+            ' Resume Next passes over an End statement). The message is
             ' shown and then the program stops. The folder test ignores case.
             Err.Raise(vbObjectError + 999, clsLanguageInterface.GetListItem("fec5bac2-e997-4b1e-826a-86a661537460"), clsLanguageInterface.GetListItem("32a413b0-fcee-4876-a781-e75676410832"))
-            End
+            Environment.Exit(0)
         End If
 
         ' Example: "C:\Server\Config" becomes "C:\Server".
@@ -127,7 +128,8 @@ Module General
                 CheckFile(sAppArgs(1), UpgradeType.Installation, sAppArgs(2))
             End If
             HideStatus()
-            Application.Exit()
+            bBusy = False
+            mainForm.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
 
         ElseIf sAppArgs(0) = "-U" Or sAppArgs(0) = "-u" Then
 
@@ -135,7 +137,8 @@ Module General
 
             mainForm.AddProgressBarPanel()
             CheckFile(sAppArgs(1), UpgradeType.Uninstall, "")
-            Application.Exit()
+            bBusy = False
+            mainForm.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
 
         Else
 
@@ -161,10 +164,10 @@ Module General
 
             Else
 
-                ' As with the folder check, the error is shown and then End stops the program.
+                ' As with the folder check, the error is shown and then Environment.Exit stops the program.
                 ' Normal mode cannot run without httpd.conf.
                 Err.Raise(vbObjectError + 999, clsLanguageInterface.GetListItem("fec5bac2-e997-4b1e-826a-86a661537460"), clsLanguageInterface.GetListItem("7f11c94a-c6cd-452f-8131-074cb2f3c2d0"))
-                End
+                Environment.Exit(0)
 
             End If
 
@@ -235,6 +238,7 @@ ErrorHandler:
                     SetKeyValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\{8CB53FBC-45FA-4041-AC39-B29364FA7CD4}", "TUPD", oUpdateCheck.MessageTitle)
                 End If
             End If
+            mainForm.bCheciking = False
 
         Catch ex As Exception
             UpdateVersionPanel(clsLanguageInterface.GetListItem("3005babf-3f10-4413-a493-f8b73323bb50") & " " & thisVersionAndBuild)
@@ -312,7 +316,7 @@ ErrorHandler:
 
     Private Sub oUpdateCheck_OnDownloadComplete(ByVal File As String) Handles oUpdateCheck.OnDownloadComplete
 
-        DownloadForm.Hide()
+        DownloadForm.Invoke(New MethodInvoker(AddressOf DownloadForm.Close))
         mainForm.AddProgressBarPanel()
         CheckFile(File, UpgradeType.Installation, "")
         mainForm.AddServerVerionPanel()

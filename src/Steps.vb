@@ -19,7 +19,7 @@ Public Class Steps
     End Sub
 
     Public Sub Save(ByVal node As XmlNode)
-        Dim sFile As String = node.Attributes.Item("file").InnerXml
+        Dim sFile As String = node.Attributes("file").InnerXml
         Dim sDir As String = RewritePath(node.Attributes("path").InnerXml)
         General.AddStatus("Unzipping: " & sFile & " - " & clsLanguageInterface.GetListItem("64a961a4-4d4a-47e1-8a91-eec4bf386333") & " " & sDir)
         Dim e As Chilkat.ZipEntry = ckZip.GetEntryByName(sFile)
@@ -31,7 +31,7 @@ Public Class Steps
     End Sub
 
     Public Sub Execute(ByVal node As XmlNode)
-        Dim sFile As String = node.Attributes.Item("file").InnerXml
+        Dim sFile As String = node.Attributes("file").InnerXml
         Dim sParams As String
         Dim pProcess As Process
 
@@ -40,7 +40,7 @@ Public Class Steps
         Dim e As Chilkat.ZipEntry = ckZip.GetEntryByName(sFile)
         If Not (e Is Nothing) Then
             e.ExtractInto(sTempDir)
-            sParams = node.Attributes.Item("params").InnerXml
+            sParams = node.Attributes("params").InnerXml
             pProcess = New Process()
             pProcess.StartInfo.FileName = sTempDir & sDirSeperator & sFile
             pProcess.StartInfo.Arguments = sParams
@@ -80,7 +80,7 @@ Public Class Steps
         Else
             sURL = "http://localhost:" & General.activePort & "/"
         End If
-        sURL = node.Attributes.Item("url").InnerXml.Replace("[server_url]", sURL)
+        sURL = node.Attributes("url").InnerXml.Replace("[server_url]", sURL)
         sURL = sURL & "?lid=" & clsLanguageInterface.CurrentLanguageID & "&" & "cid=" & clsLanguageInterface.CurrentCountryID
         Dim pProcess As New Process()
         pProcess.StartInfo.FileName = sShell
@@ -91,7 +91,7 @@ Public Class Steps
     End Sub
 
     Public Sub Unzip(ByVal node As XmlNode)
-        Dim sFile As String = node.Attributes.Item("file").InnerXml
+        Dim sFile As String = node.Attributes("file").InnerXml
         Dim sDir As String = RewritePath(node.Attributes("path").InnerXml)
         General.AddStatus(clsLanguageInterface.GetListItem("9bd8d075-2e70-4c4f-b17f-2c526f5191f9") & " " & sFile & " - " & clsLanguageInterface.GetListItem("64a961a4-4d4a-47e1-8a91-eec4bf386333") & " " & sDir)
         Dim e As Chilkat.ZipEntry = ckZip.GetEntryByName(sFile)
@@ -125,7 +125,7 @@ Public Class Steps
     End Sub
 
     Public Sub CreateFolder(ByVal node As XmlNode)
-        Dim sDir As String = RewritePath(node.Attributes.Item("path").InnerXml)
+        Dim sDir As String = RewritePath(node.Attributes("path").InnerXml)
         Directory.CreateDirectory(sDir)
     End Sub
 

@@ -122,6 +122,7 @@ Module Updates
 
             xNodeList = xUpgradeXml.SelectNodes("/install/installpath[@type='" & sType & "']/step")
             iFailures = 0
+            bHaltUpdates = False
 
             pLog.WriteToLog("Number of Steps to Complete: " & xNodeList.Count)
 
@@ -218,6 +219,7 @@ Module Updates
                             StopMySQLAndWait()
                             If (MySQLServiceStatus() <> ServiceControllerStatus.Stopped) Then
                                 AddStatus(clsLanguageInterface.GetListItem("79068aa9-6a18-4609-837a-67becd19a95a"))
+                                iFailures = iFailures + 1
                                 Exit For
                             Else
                                 AddStatus(clsLanguageInterface.GetListItem("3da5f457-9714-406d-87af-c78340ee465d"))
@@ -230,6 +232,7 @@ Module Updates
                             StartMySQLAndWait()
                             If (MySQLServiceStatus() <> ServiceControllerStatus.Running) Then
                                 AddStatus(clsLanguageInterface.GetListItem("610d5bef-743d-434b-a7b3-3848aeeb1d79"))
+                                iFailures = iFailures + 1
                                 Exit For
                             Else
                                 AddStatus(clsLanguageInterface.GetListItem("3d94e55f-df62-4c7f-96dc-25df8991a8c0"))
@@ -355,7 +358,7 @@ Module Updates
                             pLog.WriteToLog("Step (" & i + 1 & ") : DELETEFILE : Completed")
                         Case Else
                             'unhandled step!
-                            AddStatus(clsLanguageInterface.GetListItem("5d9fbaa3-f446-4a28-bb52-bcd6df59a0be " & xNodeList.Item(i).Attributes("type").InnerXml))
+                            AddStatus(clsLanguageInterface.GetListItem("5d9fbaa3-f446-4a28-bb52-bcd6df59a0be") & " " & xNodeList.Item(i).Attributes("type").InnerXml)
                             Throw New ApplicationException("Unhandled Step: " & xNodeList.Item(i).Attributes("type").InnerXml)
                     End Select
                 Catch ex As Exception

@@ -76,6 +76,7 @@ Public Class ServiceTests
         Finally
             File.WriteAllText(conf, original)
             CymeVio.General.activePort = 27185
+            f.txtPort.Text = "27185"
         End Try
     End Sub
 
@@ -100,6 +101,7 @@ Public Class ServiceTests
         Finally
             File.WriteAllText(conf, original)
             CymeVio.General.activePort = 27185
+            f.txtPort.Text = "27185"
         End Try
     End Sub
 
