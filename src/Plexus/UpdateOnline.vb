@@ -6,7 +6,7 @@ Namespace Global.Plexus.Update
     ''' <summary>
     ''' Client of the update service. For each product code the service at General.updateURL
     ''' serves "&lt;code&gt;.xml": &lt;product&gt; holding an &lt;update version="..."/&gt; for each update and a
-    ''' &lt;notice title="tupd dd/MM/yyyy n" file="x.tupd"/&gt; for each notice.
+    ''' &lt;notice title="tupd yyyy-MM-dd n" file="x.tupd"/&gt; for each notice.
     ''' An unreachable service or a bad document counts as nothing found.
     ''' </summary>
     Public Class UpdateOnline
