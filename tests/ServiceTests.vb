@@ -3,8 +3,11 @@ Imports System.Windows.Forms
 Imports Xunit
 
 Public Class ServiceTests
+    Implements IDisposable
     Private ReadOnly f As CymeVio.frmMain = MainForm()
     Private ReadOnly lines As New List(Of String)
+    Private ReadOnly httpd As String = File.ReadAllText(Conf("httpd.conf"))
+    Private ReadOnly ssl As String = File.ReadAllText(Conf("ssl.conf"))
 
     Public Sub New()
         SetService("Apache2", "Stopped")
@@ -12,6 +15,19 @@ Public Class ServiceTests
         AddHandler f.lstStatus.SelectedIndexChanged, Sub() If f.lstStatus.SelectedIndex >= 0 Then lines.Add(CStr(f.lstStatus.SelectedItem))
         Tick()
     End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        File.WriteAllText(Conf("httpd.conf"), httpd)
+        File.WriteAllText(Conf("ssl.conf"), ssl)
+        CymeVio.General.activePort = 27185
+        CymeVio.General.sSSLPort = 27443
+        f.txtPort.Text = "27185"
+        f.txtSSLPort.Text = "27443"
+    End Sub
+
+    Private Shared Function Conf(ByVal name As String) As String
+        Return Path.Combine(BasePath, "Apache2", "conf", name)
+    End Function
 
     Private Shared Function ServiceFile(ByVal name As String) As String
         Return Path.Combine(Environment.GetEnvironmentVariable("SERVICES_DIR"), name)
@@ -64,63 +80,33 @@ Public Class ServiceTests
 
     <Fact>
     Public Sub HttpPortRewritesListenLineAndRestartsApache()
-        Dim conf As String = Path.Combine(BasePath, "Apache2", "conf", "httpd.conf")
-        Dim original As String = File.ReadAllText(conf)
-        Try
-            SetService("Apache2", "Running")
-            f.txtPort.Text = "28000"
-            f.cmdPortSet.PerformClick()
-            Assert.Equal(original.Replace("Listen 27185" & vbCrLf, "Listen 28000" & vbCrLf), File.ReadAllText(conf))
-            Assert.Equal({"Configuration written.", "Web server restarted successfully."}, lines)
-            Assert.Equal("Running", File.ReadAllText(ServiceFile("Apache2")))
-        Finally
-            File.WriteAllText(conf, original)
-            CymeVio.General.activePort = 27185
-            f.txtPort.Text = "27185"
-        End Try
+        SetService("Apache2", "Running")
+        f.txtPort.Text = "28000"
+        f.cmdPortSet.PerformClick()
+        Assert.Equal(httpd.Replace("Listen 27185" & vbCrLf, "Listen 28000" & vbCrLf), File.ReadAllText(Conf("httpd.conf")))
+        Assert.Equal({"Configuration written.", "Web server restarted successfully."}, lines)
+        Assert.Equal("Running", File.ReadAllText(ServiceFile("Apache2")))
     End Sub
 
     <Fact>
-    Public Sub PortOutsideRangeIsRefusedAndFileKept()
-        Dim conf As String = Path.Combine(BasePath, "Apache2", "conf", "httpd.conf")
-        Dim original As String = File.ReadAllText(conf)
+    Public Sub PortOutsideRangeIsRefusedAndFailedRestartReported()
         f.txtPort.Text = "1024"
         Assert.Contains("1025", AnswerBox(Sub() f.cmdPortSet.PerformClick()))
-        Assert.Equal(original, File.ReadAllText(conf))
-    End Sub
-
-    <Fact>
-    Public Sub RestartFailsWhenApacheDoesNotStop()
-        Dim conf As String = Path.Combine(BasePath, "Apache2", "conf", "httpd.conf")
-        Dim original As String = File.ReadAllText(conf)
-        Try
-            SetService("Apache2", "Paused")
-            f.txtPort.Text = "28001"
-            f.cmdPortSet.PerformClick()
-            Assert.Equal({"Configuration written.", "Web server restart failed."}, lines)
-        Finally
-            File.WriteAllText(conf, original)
-            CymeVio.General.activePort = 27185
-            f.txtPort.Text = "27185"
-        End Try
+        Assert.Equal(httpd, File.ReadAllText(Conf("httpd.conf")))
+        SetService("Apache2", "Paused")
+        f.txtPort.Text = "28001"
+        f.cmdPortSet.PerformClick()
+        Assert.Equal({"Configuration written.", "Web server restart failed."}, lines)
     End Sub
 
     <Fact>
     Public Sub HttpsPortRewritesSslConf()
-        Dim conf As String = Path.Combine(BasePath, "Apache2", "conf", "ssl.conf")
-        Dim original As String = File.ReadAllText(conf)
-        Try
-            SetService("Apache2", "Running")
-            f.txtSSLPort.Text = "28443"
-            f.btnSSLPort.PerformClick()
-            Assert.Equal(original.Replace("27443", "28443"), File.ReadAllText(conf))
-            Assert.Equal(28443, CymeVio.General.sSSLPort)
-            Assert.Equal("Running", File.ReadAllText(ServiceFile("Apache2")))
-        Finally
-            File.WriteAllText(conf, original)
-            CymeVio.General.sSSLPort = 27443
-            f.txtSSLPort.Text = "27443"
-        End Try
+        SetService("Apache2", "Running")
+        f.txtSSLPort.Text = "28443"
+        f.btnSSLPort.PerformClick()
+        Assert.Equal(ssl.Replace("27443", "28443"), File.ReadAllText(Conf("ssl.conf")))
+        Assert.Equal(28443, CymeVio.General.sSSLPort)
+        Assert.Equal("Running", File.ReadAllText(ServiceFile("Apache2")))
     End Sub
 
     <Fact>
