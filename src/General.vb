@@ -304,6 +304,12 @@ ErrorHandler:
 
     Private Sub oUpdateCheck_OnProgressChanged(ByVal bytesRead As Integer, ByVal totalBytes As Integer) Handles oUpdateCheck.OnProgressChanged
 
+        ' Raised on the download thread: the window is updated on its own thread, as mono's drawing
+        ' can't be shared between threads.
+        If DownloadForm.InvokeRequired Then
+            DownloadForm.Invoke(New UpdaterCheck.OnProgressChangedEventHandler(AddressOf oUpdateCheck_OnProgressChanged), bytesRead, totalBytes)
+            Exit Sub
+        End If
         ' Maximum is set before Value because a Value above Maximum throws. totalBytes must be
         ' above zero. Example: 51200 of 204800 bytes shows "25% : 50KB / 200KB".
         DownloadForm.barDownload.Maximum = totalBytes
@@ -316,7 +322,11 @@ ErrorHandler:
 
     Private Sub oUpdateCheck_OnDownloadComplete(ByVal File As String) Handles oUpdateCheck.OnDownloadComplete
 
-        DownloadForm.Invoke(New MethodInvoker(AddressOf DownloadForm.Close))
+        If DownloadForm.InvokeRequired Then
+            DownloadForm.Invoke(New UpdaterCheck.OnDownloadCompleteEventHandler(AddressOf oUpdateCheck_OnDownloadComplete), File)
+            Exit Sub
+        End If
+        DownloadForm.Close()
         mainForm.AddProgressBarPanel()
         CheckFile(File, UpgradeType.Installation, "")
         mainForm.AddServerVerionPanel()

@@ -4,14 +4,20 @@
 set -o pipefail
 cd "$(dirname "$0")/.."
 dotnet build tests/CymeVio.Tests.vbproj -nologo -v q || exit 1
-T=$(mktemp -d)
-mkdir -p "$T/base/CONFIG"
-cp -r stubs/bundle/. "$T/base/"
-cp -r tests/bin/Debug/net48/. "$T/base/CONFIG/"
-cp -r ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/. "$T/base/CONFIG/"
-export TEMP=$T MONO_IOMAP=all SERVICES_DIR=$T/services
-xvfb-run -a mono "$T/base/CONFIG/xunit.console.exe" "$T/base/CONFIG/CymeVio.Tests.dll" -noappdomain -noshadow "$@" | tee "$T/out"
+run() {
+  T=$(mktemp -d)
+  mkdir -p "$T/base/CONFIG"
+  cp -r stubs/bundle/. "$T/base/"
+  cp -r tests/bin/Debug/net48/. "$T/base/CONFIG/"
+  cp -r ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/. "$T/base/CONFIG/"
+  TEMP=$T MONO_IOMAP=all SERVICES_DIR=$T/services xvfb-run -a mono "$T/base/CONFIG/xunit.console.exe" \
+    "$T/base/CONFIG/CymeVio.Tests.dll" -noappdomain -noshadow "$@" | tee "$T/out"
+}
+run "$@"
 rc=$?
+# Mono 6.8 now and then crashes natively inside the runner, or Xvfb is not ready; such a run (no
+# summary, or no display) is run once more, in a new base folder. Failed tests are not run again.
+if ! grep -q 'Total: ' "$T/out" || grep -q 'Could not open display' "$T/out"; then echo "runner crashed; running once more"; run "$@"; rc=$?; fi
 line=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+' "$T/out" | tail -1)
 total=$(echo "$line" | sed -E 's/Total: ([0-9]+).*/\1/'); failed=$(echo "$line" | sed -E 's/.*Failed: ([0-9]+)/\1/')
 echo "$((total - failed)) passed, ${failed:-0} failed"
