@@ -322,11 +322,7 @@ ErrorHandler:
 
     Private Sub oUpdateCheck_OnDownloadComplete(ByVal File As String) Handles oUpdateCheck.OnDownloadComplete
 
-        If DownloadForm.InvokeRequired Then
-            DownloadForm.Invoke(New UpdaterCheck.OnDownloadCompleteEventHandler(AddressOf oUpdateCheck_OnDownloadComplete), File)
-            Exit Sub
-        End If
-        DownloadForm.Close()
+        DownloadForm.Invoke(New MethodInvoker(AddressOf DownloadForm.Close))
         mainForm.AddProgressBarPanel()
         CheckFile(File, UpgradeType.Installation, "")
         mainForm.AddServerVerionPanel()
