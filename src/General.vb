@@ -54,9 +54,9 @@ Module General
         Dim sEndPath As String = strDirSep & "CONFIG"
 
         If Strings.Right(UCase(basePath), Len(sEndPath)) <> sEndPath Then
-            ' The raise jumps to ErrorHandler, whose Resume Next lands on Environment.Exit (this compiler's
-            ' Resume Next passes over an End statement). The message is
-            ' shown and then the program stops. The folder test ignores case.
+            ' The raise jumps to ErrorHandler, whose Resume Next lands on Environment.Exit (Resume Next
+            ' passes over an End statement). The message is shown and then the program stops. The
+            ' folder test ignores case.
             Err.Raise(vbObjectError + 999, clsLanguageInterface.GetListItem("fec5bac2-e997-4b1e-826a-86a661537460"), clsLanguageInterface.GetListItem("32a413b0-fcee-4876-a781-e75676410832"))
             Environment.Exit(0)
         End If
