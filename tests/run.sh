@@ -10,7 +10,8 @@ run() {
   cp -r stubs/bundle/. "$T/base/"
   cp -r tests/bin/Debug/net48/. "$T/base/CONFIG/"
   cp -r ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/. "$T/base/CONFIG/"
-  TEMP=$T MONO_IOMAP=all SERVICES_DIR=$T/services xvfb-run -a mono "$T/base/CONFIG/xunit.console.exe" \
+  # HOME is the run's own, so the tests use their own mono registry (HKCU) and not the user's.
+  HOME=$T TEMP=$T MONO_IOMAP=all SERVICES_DIR=$T/services xvfb-run -a mono "$T/base/CONFIG/xunit.console.exe" \
     "$T/base/CONFIG/CymeVio.Tests.dll" -noappdomain -noshadow "$@" | tee "$T/out"
 }
 run "$@"
