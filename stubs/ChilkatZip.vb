@@ -1,4 +1,6 @@
-' Stand-in for the Chilkat zip component, over DotNetZip.
+' Stand-in for the Chilkat zip component, over DotNetZip. On a Unix host what it extracts to a
+' folder gets its execute bits (libc's chmod), so an extracted program may be run, as Windows lets
+' an extracted .exe run.
 Imports System.IO
 Imports Ionic.Zip
 
@@ -165,12 +167,15 @@ Namespace Chilkat
             _e = e
         End Sub
 
+        Private Declare Function chmod Lib "libc" (ByVal path As String, ByVal mode As Integer) As Integer
+
         Friend Shared Sub Write(ByVal e As Ionic.Zip.ZipEntry, ByVal owner As Zip, ByVal target As Object)
             Dim pw As String = If(e.UsesEncryption, owner.Password, Nothing)
             If TypeOf target Is Stream Then
                 e.ExtractWithPassword(CType(target, Stream), pw)
             Else
                 e.ExtractWithPassword(CStr(target), ExtractExistingFileAction.OverwriteSilently, pw)
+                If Environment.OSVersion.Platform = PlatformID.Unix And Not e.IsDirectory Then chmod(Path.Combine(CStr(target), e.FileName).Replace("\"c, "/"c), &O755)
             End If
         End Sub
 

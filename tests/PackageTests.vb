@@ -98,11 +98,14 @@ Public Class PackageTests
         File.SetAttributes(ro, FileAttributes.ReadOnly)
         File.WriteAllText(Path.Combine(web, "old.txt"), "o")
         Directory.CreateDirectory(Path.Combine(BasePath, "oldfolder", "sub"))
-        Run("<step type=""SAVE"" file=""site/a.txt"" path=""[web_path]""/><step type=""UNZIP"" file=""pack.zip"" path=""[base_path]\unz""/>" &
+        Run("<step type=""SAVE"" file=""site/a.txt"" path=""[web_path]""/><step type=""EXECUTE"" file=""hello.exe"" params=""alpha beta""/>" &
+            "<step type=""UNZIP"" file=""pack.zip"" path=""[base_path]\unz""/>" &
             "<step type=""CREATEFOLDER"" path=""[temp]\made""/><step type=""PROCESSDIRECTORY"" path=""[temp]\ro""/>" &
             "<step type=""DELETEFILE"" path=""[web_path]\"" file=""old.txt""/><step type=""DELETEFOLDER"" path=""[base_path]\oldfolder""/>",
-            {"site/a.txt", "saved", "pack.zip", ZipOf("", {"b/c.txt", New Byte(2999999) {}})}, Nothing)
+            {"site/a.txt", "saved", "hello.exe", Text.Encoding.ASCII.GetBytes("#!/bin/sh" & vbLf & "echo ""ran with $*"" > ""$TEMP/executed.txt"""), "pack.zip", ZipOf("", {"b/c.txt", New Byte(2999999) {}})}, Nothing)
         Assert.Equal("saved", File.ReadAllText(Path.Combine(web, "site", "a.txt")))
+        Assert.Equal("ran with alpha beta" & vbLf, File.ReadAllText(Path.Combine(Tmp, "executed.txt")))
+        Assert.False(File.Exists(Path.Combine(Tmp, "hello.exe")))
         Assert.Equal(3000000, New FileInfo(Path.Combine(BasePath, "unz", "b", "c.txt")).Length)
         Assert.Contains(Panel, Function(p) Regex.IsMatch(p, "^Unzipping: pack\.zip \d+%$"))
         Assert.True(Directory.Exists(Path.Combine(Tmp, "made")))
@@ -110,9 +113,9 @@ Public Class PackageTests
         Assert.False(File.Exists(Path.Combine(web, "old.txt")))
         Assert.False(Directory.Exists(Path.Combine(BasePath, "oldfolder")))
         Assert.Equal(Term("594d1705-f4c0-4975-9898-39144f8bc1cb"), Lines.Last())
-        Assert.Equal(6, MainForm().pnlProgress.Maximum)
+        Assert.Equal(7, MainForm().pnlProgress.Maximum)
         Dim log() As String = File.ReadAllLines(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Contoso Labs", "Server.log"))
-        Assert.EndsWith("Step (6) : DELETEFOLDER : Completed", log(log.Length - 2))
+        Assert.EndsWith("Step (7) : DELETEFOLDER : Completed", log(log.Length - 2))
         Assert.EndsWith("Update Completed with no Errors", log.Last())
     End Sub
 
