@@ -29,11 +29,11 @@ Module FileAccess
 		
 		Exit Function
 		
-' After the error is shown, execution resumes at the statement following the one that failed.
+' After the error is shown, an empty string is returned, as for a missing file.
 PROC_ERR: 
 		showError("loadString", filename)
 		Err.Clear()
-        Resume Next
+        loadString = ""
 	End Function
 
     Function loadBinary(ByRef filename As String) As String

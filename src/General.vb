@@ -221,18 +221,22 @@ ErrorHandler:
 
                 sMessage = clsLanguageInterface.GetListItem("440c2080-11d1-47ee-bde3-a65f5ee9fa1f")
 
-                If MessageBox.Show(mainForm, sMessage, clsLanguageInterface.GetListItem("abd0fd74-a0df-4b40-a3d3-4ae94bc3d6d6"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+                ' This runs on the check thread: the prompt, the updater and the download window run
+                ' on the main window's own thread.
+                If CType(mainForm.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show(mainForm, sMessage, clsLanguageInterface.GetListItem("abd0fd74-a0df-4b40-a3d3-4ae94bc3d6d6"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2))), DialogResult) = DialogResult.Yes Then
 
                     ' Both values are quoted so a path with spaces stays one argument.
-                    mainForm.RunUpdater("/c """ & sProductCode & """ " & "/a " & """" & Application.ExecutablePath & """")
+                    mainForm.Invoke(New MethodInvoker(Sub() mainForm.RunUpdater("/c """ & sProductCode & """ " & "/a " & """" & Application.ExecutablePath & """")))
 
                 End If
 
             ElseIf oUpdateCheck.CheckForMessage(sTUPD) Then
                 sMessage = clsLanguageInterface.GetListItem("440c2080-11d1-47ee-bde3-a65f5ee9fa1f")
-                If MessageBox.Show(mainForm, sMessage, clsLanguageInterface.GetListItem("fec5bac2-e997-4b1e-826a-86a661537460"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
-                    DownloadForm = New frmDownload()
-                    DownloadForm.ShowDialog(mainForm)
+                If CType(mainForm.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show(mainForm, sMessage, clsLanguageInterface.GetListItem("fec5bac2-e997-4b1e-826a-86a661537460"), MessageBoxButtons.YesNo, MessageBoxIcon.Question))), DialogResult) = DialogResult.Yes Then
+                    mainForm.Invoke(New MethodInvoker(Sub()
+                                                          DownloadForm = New frmDownload()
+                                                          DownloadForm.ShowDialog(mainForm)
+                                                      End Sub))
                     ' Stores the notice title as TUPD, the value passed to CheckForMessage on the
                     ' next check.
                     SetKeyValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\{8CB53FBC-45FA-4041-AC39-B29364FA7CD4}", "TUPD", oUpdateCheck.MessageTitle)
@@ -294,9 +298,10 @@ ErrorHandler:
         sArgs = Command()
 
         Dim sSeperator As String = " "
-        ' The text is split on single spaces, so a path containing spaces arrives in pieces. With
-        ' no arguments the array still holds one empty string, so index 0 is always present.
+        ' With no arguments the array holds one empty string, so index 0 is always present.
         aryArgs = sArgs.Split(sSeperator.ToCharArray)
+        ' The runtime's own list keeps a quoted path that contains spaces in one piece.
+        If sArgs.Length > 0 Then aryArgs = Environment.GetCommandLineArgs().Skip(1).ToArray()
 
         Return aryArgs
 
@@ -323,12 +328,15 @@ ErrorHandler:
     Private Sub oUpdateCheck_OnDownloadComplete(ByVal File As String) Handles oUpdateCheck.OnDownloadComplete
 
         DownloadForm.Invoke(New MethodInvoker(AddressOf DownloadForm.Close))
-        mainForm.AddProgressBarPanel()
-        CheckFile(File, UpgradeType.Installation, "")
-        mainForm.AddServerVerionPanel()
-        ' Starts a new check thread after the download is installed.
-        getServerVersions()
-        mainForm.bCheciking = False
+        ' Raised on the download thread: the install runs on the main window's own thread.
+        mainForm.Invoke(New MethodInvoker(Sub()
+                                              mainForm.AddProgressBarPanel()
+                                              CheckFile(File, UpgradeType.Installation, "")
+                                              mainForm.AddServerVerionPanel()
+                                              ' Starts a new check thread after the download is installed.
+                                              getServerVersions()
+                                              mainForm.bCheciking = False
+                                          End Sub))
     End Sub
 
 End Module

@@ -210,7 +210,6 @@ Public Class Steps
         tmp = Replace(tmp, "[web_path]", General.basePath & "\Apache2\htdocs")
         tmp = Replace(tmp, "[system_folder]", System.Environment.SystemDirectory)
         tmp = Replace(tmp, "[server_url]", "http://localhost:" & General.activePort & "/")
-        tmp = Replace(tmp, "[temp]", sTempDir)
         'sTempDir should not have the '\' on the end.
         tmp = Replace(tmp, "[temp]", striptrailingbs(sTempDir))
         Return tmp

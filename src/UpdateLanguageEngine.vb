@@ -74,8 +74,8 @@ Public Class UpdateLanguageEngine
                 Next i
                 If bSuccess Then
                     Dim icount As Integer = asTotalVals.Count
-                    ReDim aIds(icount)
-                    ReDim aVals(icount)
+                    ReDim aIds(icount - 1)
+                    ReDim aVals(icount - 1)
                     For i = 0 To icount - 1
                         aIds(i) = CStr(asTotalIDs.Item(i))
                         aVals(i) = CStr(asTotalVals.Item(i))

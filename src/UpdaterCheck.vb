@@ -41,7 +41,7 @@ Public Class UpdaterCheck
             If Convert.ToDateTime(rv(1), ci) < Convert.ToDateTime(av(1), ci) Then
                 CheckForMessage = True
             Else
-                If Convert.ToDateTime(rv(1)) = Convert.ToDateTime(av(1)) Then
+                If Convert.ToDateTime(rv(1), ci) = Convert.ToDateTime(av(1), ci) Then
                     If Convert.ToInt32(rv(2)) < Convert.ToInt32(av(2)) Then
                         CheckForMessage = True
                     End If

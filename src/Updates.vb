@@ -97,6 +97,7 @@ Module Updates
                     End Try
 
             End Select
+            ckzip.CloseZip()
 
 
             globals.mainForm.mnuLanguage.Enabled = True

@@ -233,8 +233,7 @@ Public Class clsLanguageInterface
             For i = 0 To m_LangIDs.Count - 1
                 If CStr(m_LangIDs(i)) = "kor" AndAlso Not AreFontsInstalled(CStr(m_LangIDs(i))) Then
                     RemoveLanguageFromList(i)
-                End If
-                If CStr(m_LangIDs(i)) = "jpn" AndAlso Not AreFontsInstalled(CStr(m_LangIDs(i))) Then
+                ElseIf CStr(m_LangIDs(i)) = "jpn" AndAlso Not AreFontsInstalled(CStr(m_LangIDs(i))) Then
                     RemoveLanguageFromList(i)
                 End If
             Next
@@ -382,8 +381,8 @@ Public Class clsLanguageInterface
 
                 If bRet Then
                     Dim len As Integer = aValsAL.Count
-                    ReDim aIds(len)
-                    ReDim aVals(len)
+                    ReDim aIds(len - 1)
+                    ReDim aVals(len - 1)
 
                     For i = 0 To len - 1
                         aIds(i) = CStr(aIdsAL(i))

@@ -134,7 +134,7 @@ Partial Public Class frmMain
             saveString(basePath & "\Apache2\conf\httpd.conf", FileW)
             ' Set before the restart, so the HTTP admin link uses the new port even if the restart
             ' fails.
-            activePort = txtPort.Text
+            activePort = CInt(Val(txtPort.Text))
 
             sStatus = clsLanguageInterface.GetListItem("2c2181ea-cd5e-48a7-b6ba-8862bc88c959") 'configuration written
 

@@ -6,6 +6,7 @@ Imports System.Runtime.InteropServices ' Namespace containing the DllImport inte
 Imports microsoft.Win32 ' Namespace containing the RegistryKey class
 Imports System.Security.Cryptography
 Imports System.ServiceProcess
+Imports System.Text.RegularExpressions
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
@@ -32,9 +33,9 @@ Partial Public Class frmMain
         ' branch. Accepted range is 1025 to 32767 inclusive.
         If Val(txtSSLPort.Text) >= 1025 And Val(txtSSLPort.Text) <= 32767 Then
             Dim strData As String = FileAccess.loadString(General.basePath & "\Apache2\conf\ssl.conf")
-            ' Every occurrence of the current port's digits in ssl.conf is replaced, not just one
-            ' directive.
-            strData = strData.Replace(sSSLPort.ToString, txtSSLPort.Text)
+            ' Every occurrence of the current port in ssl.conf is replaced, not just one directive,
+            ' but not digits within a longer number. The number is written as Val reads it.
+            strData = Regex.Replace(strData, "(?<![0-9])" & sSSLPort & "(?![0-9])", CStr(CInt(Val(txtSSLPort.Text))))
             FileAccess.saveString(General.basePath & "\Apache2\conf\ssl.conf", strData)
 
             AddStatus(GetListItem("2c2181ea-cd5e-48a7-b6ba-8862bc88c959"))
@@ -61,7 +62,7 @@ Partial Public Class frmMain
             ' The stored port changes only after the service is running again. After a failed
             ' restart it still holds the old number, and the next attempt searches the file for
             ' that.
-            sSSLPort = CInt(txtSSLPort.Text)
+            sSSLPort = CInt(Val(txtSSLPort.Text))
             AddStatus(GetListItem("6dbeb857-ac9d-4681-9f66-79bbf28495ab"))
             Thread.Sleep(2000)
             HideStatus()
@@ -103,32 +104,36 @@ Partial Public Class frmMain
         Dim sMessage As String
         If oUpdateCheck.CheckForUpdate Then
             sMessage = GetListItem("440c2080-11d1-47ee-bde3-a65f5ee9fa1f")
-            Dim result As DialogResult = MessageBox.Show(mainForm, CStr(sMessage), GetListItem("abd0fd74-a0df-4b40-a3d3-4ae94bc3d6d6"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, _
-                MessageBoxDefaultButton.Button1)
+            ' This runs on the check thread: the prompts, the updater, the timer and the download
+            ' window run on the main window's own thread.
+            Dim result As DialogResult = CType(mainForm.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show(mainForm, CStr(sMessage), GetListItem("abd0fd74-a0df-4b40-a3d3-4ae94bc3d6d6"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, _
+                MessageBoxDefaultButton.Button1))), DialogResult)
 
             If result = DialogResult.Yes Then
                 ' Builds e.g. /c "code" /a "C:\path\app.exe". The quotes keep values with spaces
                 ' as single arguments.
-                mainForm.RunUpdater("/c """ & sProductCode & """" & " /a " & """" & Application.ExecutablePath & """")
+                mainForm.Invoke(New MethodInvoker(Sub() mainForm.RunUpdater("/c """ & sProductCode & """" & " /a " & """" & Application.ExecutablePath & """")))
             Else 'the user does not want to do the upgrade.
                 bCheciking = False
             End If
         ElseIf oUpdateCheck.CheckForMessage(sTUPD) Then
             sMessage = GetListItem("440c2080-11d1-47ee-bde3-a65f5ee9fa1f")
-            Dim result As DialogResult = MessageBox.Show(mainForm, CStr(sMessage), GetListItem("fec5bac2-e997-4b1e-826a-86a661537460"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
+            Dim result As DialogResult = CType(mainForm.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show(mainForm, CStr(sMessage), GetListItem("fec5bac2-e997-4b1e-826a-86a661537460"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning))), DialogResult)
             If result = DialogResult.Yes Then
                 ' Checks for an update again before falling back to the notice download.
                 If oUpdateCheck.CheckForUpdate Then
-                    mainForm.RunUpdater("/c """ & sProductCode & """" & " /a " & """" & Application.ExecutablePath & """")
+                    mainForm.Invoke(New MethodInvoker(Sub() mainForm.RunUpdater("/c """ & sProductCode & """" & " /a " & """" & Application.ExecutablePath & """")))
                 ElseIf oUpdateCheck.CheckForMessage(sTUPD) Then
-                    'First, stop our timer
-                    mainForm.tCheckUpdate.Stop()
+                    mainForm.Invoke(New MethodInvoker(Sub()
+                                                          'First, stop our timer
+                                                          mainForm.tCheckUpdate.Stop()
 
-                    'then display frmDownload
-                    DownloadForm = New frmDownload()
-                    ' ShowDialog blocks this thread until the download form closes, so the
-                    ' registry write below happens afterwards.
-                    DownloadForm.ShowDialog(mainForm)
+                                                          'then display frmDownload
+                                                          DownloadForm = New frmDownload()
+                                                          ' ShowDialog, and so this Invoke, returns when the download form closes,
+                                                          ' so the registry write below happens afterwards.
+                                                          DownloadForm.ShowDialog(mainForm)
+                                                      End Sub))
 
                     'finally, set the TUPD so the form won't show again
                     SetKeyValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\{8CB53FBC-45FA-4041-AC39-B29364FA7CD4}", "TUPD", oUpdateCheck.MessageTitle)

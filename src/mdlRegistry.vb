@@ -136,14 +136,14 @@ Module mdlRegistry
             End Select
 
             'Reads the Value.
-            subKey = key.OpenSubKey(SubKeyName, True)
-            ' The key is opened with write access even for reading, so a key the user cannot write
-            ' yields Nothing.
+            subKey = key.OpenSubKey(SubKeyName, False)
+            ' The key is opened for reading only, so a key the user cannot write is still read.
             If subKey Is Nothing Then
                 ' Nothing is returned for a missing key, a missing value or any error.
                 Return Value
             Else
                 Value = subKey.GetValue(ValueName)
+                subKey.Close()
             End If
 
         Catch

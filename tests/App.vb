@@ -31,19 +31,24 @@ Public Module App
     End Property
 
     ''' <summary>
-    ''' Runs the action while a watcher answers the first message box that it opens with the given
-    ''' button, and returns that box's text ("" when none opened).
+    ''' Runs the action while a watcher answers each message box that it opens with the given
+    ''' button, and returns the first box's text ("" when none opened); BoxThread is the thread
+    ''' that the last box runs on.
     ''' </summary>
+    Public BoxThread As Thread
+
     Public Function AnswerBox(ByVal action As Action, Optional ByVal answer As DialogResult = DialogResult.OK) As String
         Dim text As String = ""
         Dim done As Boolean = False
+        Dim seen As New List(Of Form)
         Dim watcher As New Thread(Sub()
                                       Do Until done
                                           For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                              If f.GetType().Name = "MessageBoxForm" Then
-                                                  text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+                                              If f.GetType().Name = "MessageBoxForm" And Not seen.Contains(f) Then
+                                                  seen.Add(f)
+                                                  If seen.Count = 1 Then text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+                                                  BoxThread = CType(f.Invoke(New Func(Of Thread)(Function() Thread.CurrentThread)), Thread)
                                                   f.BeginInvoke(Sub() f.DialogResult = answer)
-                                                  Return
                                               End If
                                           Next
                                           Thread.Sleep(100)

@@ -34,7 +34,12 @@ Public Class LanguageTests
         Assert.Equal("", clsLanguageInterface.GetLanguageID(2))
         Assert.False(clsLanguageInterface.ChangeLanguage("deu", "de"))
         Assert.Equal("About", clsLanguageInterface.GetListItem("b4ed70ed-ebb4-4e9d-897f-f3b5b4111679"))
-        Dim ids() As String = Nothing, vals() As String = Nothing
+        Dim ids() As String = Nothing, vals() As String = Nothing, main() As String = Nothing, upd() As String = Nothing
+        Assert.True(clsLanguageInterface.GetCollectionOfTerms("bf12cc70-9400-4dbb-9e13-7b662a82f9a1", main, vals))
+        Assert.True(clsLanguageInterface.GetCollectionOfTerms("f5650118-4883-446f-9304-c1e473bfcb4d", upd, vals))
+        Assert.True(clsLanguageInterface.GetCollectionOfTerms("bf12cc70-9400-4dbb-9e13-7b662a82f9a1,f5650118-4883-446f-9304-c1e473bfcb4d", ids, vals))
+        Assert.Equal(main.Concat(upd), ids)
+        Assert.Equal(ids.Length, vals.Length)
         Assert.False(clsLanguageInterface.GetCollectionOfTerms("00000000-0000-0000-0000-000000000000", ids, vals))
         Assert.False(clsLanguageInterface.GetCollectionOfTerms("bf12cc70-9400-4dbb-9e13-7b662a82f9a1,00000000-0000-0000-0000-000000000000", ids, vals))
     End Sub

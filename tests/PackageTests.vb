@@ -163,14 +163,17 @@ Public Class PackageTests
         MainForm()
         Dim pack As Byte() = ZipOf("", {"app.cnfg.xml", "<languages><language id=""" & CymeVio.clsLanguageInterface.CurrentLanguageID & """ country=""" &
             CymeVio.clsLanguageInterface.CurrentCountryID & """ file=""t.xml""/></languages>", "t.xml", "<terms><collection id=""pk""><term id=""z"">Zip it?</term>" &
-            "<term id=""m"">Pack loaded</term><term id=""x"">Stop here?</term></collection></terms>"})
+            "<term id=""m"">Pack loaded</term></collection><collection id=""pk2""><term id=""x"">Stop here?</term></collection></terms>"})
         Dim saved As String = Path.Combine(Tmp, "site.zip")
-        Run("<step type=""LOADLANGUAGE"" file=""lang.zip"" path=""[temp]\lang"" collectionID=""pk""/><step type=""MESSAGE2"" termID=""m""/>" &
+        Run("<step type=""LOADLANGUAGE"" file=""lang.zip"" path=""[temp]\lang"" collectionID=""pk,pk2""/><step type=""MESSAGE2"" termID=""m""/>" &
             "<step type=""ZIP"" termID=""z"" path=""[web_path]\include""/><step type=""EXITPROMPT"" termID=""x""/><step type=""CREATEFOLDER"" path=""[temp]\never""/>",
             {"lang.zip", pack}, saved, DialogResult.Yes, DialogResult.No)
         Assert.Equal({"Zip it?", "Stop here?"}, Boxes)
         Assert.Equal({"Pack loaded", Term("a919b18d-f072-48e1-9aa3-b7c7322471f9")}, Lines.Skip(1))
         Assert.False(Directory.Exists(Path.Combine(Tmp, "never")))
+        Dim ids() As String = Nothing, vals() As String = Nothing
+        Assert.True(CymeVio.UpdateLanguageEngine.GetCollectionOfTerms("pk,pk2", ids, vals))
+        Assert.Equal({"z", "m", "x"}, ids)
         Using z As ZipFile = ZipFile.Read(saved)
             Assert.Equal({"locals.inc.php"}, z.EntryFileNames)
         End Using

@@ -102,9 +102,10 @@ Public Class ServiceTests
     <Fact>
     Public Sub HttpsPortRewritesSslConf()
         SetService("Apache2", "Running")
-        f.txtSSLPort.Text = "28443"
+        File.WriteAllText(Conf("ssl.conf"), ssl & "SSLSessionCacheTimeout 274430" & vbCrLf)
+        f.txtSSLPort.Text = "28443x"
         f.btnSSLPort.PerformClick()
-        Assert.Equal(ssl.Replace("27443", "28443"), File.ReadAllText(Conf("ssl.conf")))
+        Assert.Equal(ssl.Replace("27443", "28443") & "SSLSessionCacheTimeout 274430" & vbCrLf, File.ReadAllText(Conf("ssl.conf")))
         Assert.Equal(28443, CymeVio.General.sSSLPort)
         Assert.Equal("Running", File.ReadAllText(ServiceFile("Apache2")))
     End Sub

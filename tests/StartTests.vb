@@ -14,4 +14,14 @@ Public Class StartTests
         Windows.Forms.Application.DoEvents()
         Assert.Equal("System: Stopped", f.pnlStatus.Text)
     End Sub
+
+    <Fact>
+    Public Sub ConfFileThatCannotBeOpenedReadsAsEmptyAfterItsError()
+        MainForm()
+        Dim conf As String = IO.Path.Combine(BasePath, "Apache2", "conf", "httpd.conf"), text As String = "-"
+        Using IO.File.Open(conf, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None)
+            Assert.Contains("loadString", AnswerBox(Sub() text = CymeVio.FileAccess.loadString(conf)))
+        End Using
+        Assert.Equal("", text)
+    End Sub
 End Class

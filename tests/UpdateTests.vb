@@ -3,6 +3,7 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Threading
+Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>
@@ -71,14 +72,20 @@ Public Class UpdateTests
 
     <Theory>
     <InlineData(Nothing, True)>
+    <InlineData("tupd 2024-06-01 1", True, "ar-SA")>
     <InlineData("tupd 2024-05-31 9", True)>
     <InlineData("tupd 2024-06-02 0", False)>
     <InlineData("tupd 2024-06-01 1", True)>
     <InlineData("tupd 2024-06-01 2", False)>
     <InlineData("tupd 2024-06-01 3", False)>
-    Public Sub NoticeShownOnlyWhenLaterThanTheStoredOne(ByVal stored As String, ByVal shown As Boolean)
-        Dim c As CymeVio.UpdaterCheck = Check("note")
-        Assert.Equal(shown, c.CheckForMessage(stored))
+    Public Sub NoticeShownOnlyWhenLaterThanTheStoredOne(ByVal stored As String, ByVal shown As Boolean, Optional ByVal culture As String = "en-US")
+        Dim c As CymeVio.UpdaterCheck = Check("note"), old As Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(culture)
+        Try
+            Assert.Equal(shown, c.CheckForMessage(stored))
+        Finally
+            Thread.CurrentThread.CurrentCulture = old
+        End Try
         Assert.Equal("tupd 2024-06-01 2", c.MessageTitle())
     End Sub
 
@@ -137,6 +144,34 @@ Public Class UpdateTests
         Assert.Contains("unlock", msg)
         Assert.Equal("100% : 200KB / 200KB", CymeVio.globals.DownloadForm.lblStatus.Text)
         Assert.False(CymeVio.globals.DownloadForm.Visible)
+    End Sub
+
+    ''' <summary>
+    ''' The startup check and the timer's check run on threads of their own; the prompt for a found
+    ''' update is the main window's, on its thread.
+    ''' </summary>
+    <Theory>
+    <InlineData("getServerVersions")>
+    <InlineData("tCheckUpdate_Tick")>
+    Public Sub BackgroundChecksPromptOnTheWindowThread(ByVal start As String)
+        Dim f As CymeVio.frmMain = MainForm()
+        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Plexus\Products\{8CB53FBC-45FA-4041-AC39-B29364FA7CD4}")
+        key.SetValue("ProductCode", "upd")
+        BoxThread = Nothing
+        Try
+            Dim text As String = AnswerBox(Sub()
+                                               If start = "getServerVersions" Then CymeVio.General.getServerVersions() Else GetType(CymeVio.frmMain).GetMethod(start, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+                                               For i As Integer = 1 To 100
+                                                   If BoxThread IsNot Nothing And Not f.bCheciking Then Exit For
+                                                   Thread.Sleep(100)
+                                                   Windows.Forms.Application.DoEvents()
+                                               Next
+                                           End Sub, Windows.Forms.DialogResult.No)
+            Assert.Equal(CymeVio.clsLanguageInterface.GetListItem("440c2080-11d1-47ee-bde3-a65f5ee9fa1f"), text)
+            Assert.Same(Thread.CurrentThread, BoxThread)
+        Finally
+            key.DeleteValue("ProductCode")
+        End Try
     End Sub
 
     <Fact>

@@ -10,8 +10,9 @@ run() {
   cp -r stubs/bundle/. "$T/base/"
   cp -r tests/bin/Debug/net48/. "$T/base/CONFIG/"
   cp -r ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/. "$T/base/CONFIG/"
-  # HOME is the run's own, so the tests use their own mono registry (HKCU) and not the user's.
-  HOME=$T TEMP=$T MONO_IOMAP=all SERVICES_DIR=$T/services xvfb-run -a mono "$T/base/CONFIG/xunit.console.exe" \
+  # HOME and MONO_REGISTRY_PATH are the run's own, so the tests use their own mono registry (HKCU
+  # and HKLM) and not the user's or the machine's.
+  HOME=$T MONO_REGISTRY_PATH=$T/registry TEMP=$T MONO_IOMAP=all SERVICES_DIR=$T/services xvfb-run -a mono "$T/base/CONFIG/xunit.console.exe" \
     "$T/base/CONFIG/CymeVio.Tests.dll" -noappdomain -noshadow "$@" | tee "$T/out"
 }
 run "$@"
