@@ -328,15 +328,12 @@ ErrorHandler:
     Private Sub oUpdateCheck_OnDownloadComplete(ByVal File As String) Handles oUpdateCheck.OnDownloadComplete
 
         DownloadForm.Invoke(New MethodInvoker(AddressOf DownloadForm.Close))
-        ' Raised on the download thread: the install runs on the main window's own thread.
-        mainForm.Invoke(New MethodInvoker(Sub()
-                                              mainForm.AddProgressBarPanel()
-                                              CheckFile(File, UpgradeType.Installation, "")
-                                              mainForm.AddServerVerionPanel()
-                                              ' Starts a new check thread after the download is installed.
-                                              getServerVersions()
-                                              mainForm.bCheciking = False
-                                          End Sub))
+        mainForm.AddProgressBarPanel()
+        CheckFile(File, UpgradeType.Installation, "")
+        mainForm.AddServerVerionPanel()
+        ' Starts a new check thread after the download is installed.
+        getServerVersions()
+        mainForm.bCheciking = False
     End Sub
 
 End Module
