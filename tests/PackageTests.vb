@@ -158,6 +158,21 @@ Public Class PackageTests
         End Try
     End Sub
 
+    <Theory>
+    <InlineData("STOPMYSQL", "79068aa9-6a18-4609-837a-67becd19a95a")>
+    <InlineData("STARTMYSQL", "610d5bef-743d-434b-a7b3-3848aeeb1d79")>
+    Public Sub MySQLLeftPendingEndsTheUpdateWithErrors(ByVal stepType As String, ByVal failed As String)
+        MainForm()
+        Dim svc As String = Path.Combine(Environment.GetEnvironmentVariable("SERVICES_DIR"), "MySQL")
+        File.WriteAllText(svc, "StartPending")
+        Try
+            Run("<step type=""" & stepType & """/><step type=""CREATEFOLDER"" path=""[temp]\after""/>", {}, Nothing)
+        Finally
+            File.WriteAllText(svc, "Stopped")
+        End Try
+        Assert.Equal({Term(failed), Term("09dcb29c-a230-4ef9-ab1c-232051ddbbe2")}, Lines)
+    End Sub
+
     <Fact>
     Public Sub LanguagePackTermsShowInMessage2ZipAndExitPromptWhoseNoHalts()
         MainForm()
