@@ -1,5 +1,4 @@
 Imports Chilkat
-Imports Microsoft.VisualC
 Imports System
 Imports System.IO
 Imports System.Environment

@@ -9,10 +9,8 @@ Imports System.Web.Services
 Imports System.Web.Services.Protocols
 Imports System.ComponentModel
 Imports System.Threading
-Imports DWUpdateServiceLib
 Imports System.ServiceProcess
 Imports Microsoft.Win32
-Imports System.Deployment.Internal.CodeSigning
 Imports Chilkat
 Imports PLEngineLib
 Imports System.Web.HttpUtility
@@ -20,15 +18,12 @@ Imports System.Windows.Forms.ProgressBar
 Imports System.Security.Cryptography
 Imports dotNetFreak.WinControls.StatusBarPanels
 Imports dotNetFreak.WinControls
-Imports CymeVio.DecompressZip
 Imports Plexus
-Imports CymeVio.cSocket
 
 #End Region
 
 #Region " System.Net.Sockets Namespace "
 Imports System.Net.Sockets
-Imports CymeVio.Base64Coder
 
 #End Region
 
