@@ -211,8 +211,8 @@ ErrorHandler:
 
         Try
 
-            sProductCode = CStr(QueryValue(RegistryHive.LocalMachine, "Software\Plexus\Products\{8CB53FBC-45FA-4041-AC39-B29364FA7CD4}", "ProductCode"))
-            sTUPD = CStr(QueryValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\{8CB53FBC-45FA-4041-AC39-B29364FA7CD4}", "TUPD"))
+            sProductCode = CStr(QueryValue(RegistryHive.LocalMachine, "Software\Plexus\Products\" & strProductCode, "ProductCode"))
+            sTUPD = CStr(QueryValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\" & strProductCode, "TUPD"))
 
             mainForm.bCheciking = True
             oUpdateCheck.ProductCode = sProductCode
@@ -239,7 +239,7 @@ ErrorHandler:
                                                       End Sub))
                     ' Stores the notice title as TUPD, the value passed to CheckForMessage on the
                     ' next check.
-                    SetKeyValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\{8CB53FBC-45FA-4041-AC39-B29364FA7CD4}", "TUPD", oUpdateCheck.MessageTitle)
+                    SetKeyValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\" & strProductCode, "TUPD", oUpdateCheck.MessageTitle)
                 End If
             End If
             mainForm.bCheciking = False

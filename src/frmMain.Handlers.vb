@@ -3,8 +3,7 @@ Partial Public Class frmMain
 
     Private Sub cmdAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAbout.Click
         Dim iVer As String = Application.ProductVersion
-        ' 64 is the MsgBox Information style.
-        MsgBox(clsLanguageInterface.GetListItem("27df5168-a895-4837-b0d9-b00f44ea8ce7") & vbCr & "v" & iVer & vbCr & vbCr & "(c) 2004-2006 Fabrikam Software" & vbCr & clsLanguageInterface.GetListItem("71a3a3cc-b17b-4a77-87b7-45fb3f4af31e"), 64, clsLanguageInterface.GetListItem("18d58cb7-e246-4887-87ec-72e72367828d"))
+        MsgBox(clsLanguageInterface.GetListItem("27df5168-a895-4837-b0d9-b00f44ea8ce7") & vbCr & "v" & iVer & vbCr & vbCr & "(c) 2004-2006 Fabrikam Software" & vbCr & clsLanguageInterface.GetListItem("71a3a3cc-b17b-4a77-87b7-45fb3f4af31e"), MsgBoxStyle.Information, clsLanguageInterface.GetListItem("18d58cb7-e246-4887-87ec-72e72367828d"))
     End Sub
 
     Private Sub cmdAdminLogin_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAdminLogin.Click
@@ -175,8 +174,7 @@ Partial Public Class frmMain
             ClearStatus()
 
         Else
-            ' 48 is the MsgBox Exclamation style.
-            MsgBox(clsLanguageInterface.GetListItem("dee1a57b-0547-4ba7-830c-9f54d1354519"), 48, clsLanguageInterface.GetListItem("fec5bac2-e997-4b1e-826a-86a661537460")) 'use a port between 1025 and 32767
+            MsgBox(clsLanguageInterface.GetListItem("dee1a57b-0547-4ba7-830c-9f54d1354519"), MsgBoxStyle.Exclamation, clsLanguageInterface.GetListItem("fec5bac2-e997-4b1e-826a-86a661537460")) 'use a port between 1025 and 32767
         End If
     End Sub
 
@@ -188,7 +186,7 @@ Partial Public Class frmMain
 
         Try
             ' prompt the user if they wish to update the database
-            pCodeConf = mdlRegistry.QueryValue(Microsoft.Win32.RegistryHive.LocalMachine, "Software\Plexus\Products\{8CB53FBC-45FA-4041-AC39-B29364FA7CD4}", "ProductCode")
+            pCodeConf = mdlRegistry.QueryValue(Microsoft.Win32.RegistryHive.LocalMachine, "Software\Plexus\Products\" & strProductCode, "ProductCode")
             oUpdateCheck.ProductCode = pCodeConf
 
             ' This call's result is discarded; only the call on the next line decides the branch.

@@ -97,8 +97,8 @@ Partial Public Class frmMain
         ' download path it stays True, so later ticks start no new check.
         bCheciking = True
 
-        Dim sProductCode As String = QueryValue(RegistryHive.LocalMachine, "Software\Plexus\Products\{8CB53FBC-45FA-4041-AC39-B29364FA7CD4}", "ProductCode")
-        Dim sTUPD As String = QueryValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\{8CB53FBC-45FA-4041-AC39-B29364FA7CD4}", "TUPD")
+        Dim sProductCode As String = QueryValue(RegistryHive.LocalMachine, "Software\Plexus\Products\" & strProductCode, "ProductCode")
+        Dim sTUPD As String = QueryValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\" & strProductCode, "TUPD")
         oUpdateCheck.ProductCode = sProductCode
 
         Dim sMessage As String
@@ -136,7 +136,7 @@ Partial Public Class frmMain
                                                       End Sub))
 
                     'finally, set the TUPD so the form won't show again
-                    SetKeyValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\{8CB53FBC-45FA-4041-AC39-B29364FA7CD4}", "TUPD", oUpdateCheck.MessageTitle)
+                    SetKeyValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\" & strProductCode, "TUPD", oUpdateCheck.MessageTitle)
                 End If
             Else 'the user does not want to message check
                 bCheciking = False
