@@ -143,7 +143,7 @@ Module General
         Else
 
             'Show this to the user.
-            mainForm.AddServerVerionPanel()
+            mainForm.AddServerVersionPanel()
             mainForm.timer1.Start()
             mainForm.tCheckUpdate.Start()
             HideStatus()
@@ -214,7 +214,7 @@ ErrorHandler:
             sProductCode = CStr(QueryValue(RegistryHive.LocalMachine, "Software\Plexus\Products\" & strProductCode, "ProductCode"))
             sTUPD = CStr(QueryValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\" & strProductCode, "TUPD"))
 
-            mainForm.bCheciking = True
+            mainForm.bChecking = True
             oUpdateCheck.ProductCode = sProductCode
 
             If oUpdateCheck.CheckForUpdate Then
@@ -242,7 +242,7 @@ ErrorHandler:
                     SetKeyValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\" & strProductCode, "TUPD", oUpdateCheck.MessageTitle)
                 End If
             End If
-            mainForm.bCheciking = False
+            mainForm.bChecking = False
 
         Catch ex As Exception
             UpdateVersionPanel(clsLanguageInterface.GetListItem("3005babf-3f10-4413-a493-f8b73323bb50") & " " & thisVersionAndBuild)
@@ -330,10 +330,10 @@ ErrorHandler:
         DownloadForm.Invoke(New MethodInvoker(AddressOf DownloadForm.Close))
         mainForm.AddProgressBarPanel()
         CheckFile(File, UpgradeType.Installation, "")
-        mainForm.AddServerVerionPanel()
+        mainForm.AddServerVersionPanel()
         ' Starts a new check thread after the download is installed.
         getServerVersions()
-        mainForm.bCheciking = False
+        mainForm.bChecking = False
     End Sub
 
 End Module

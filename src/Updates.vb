@@ -13,11 +13,11 @@ Module Updates
     Private ckzip As Chilkat.Zip
 
     ' Store the logging path for the application...
-    Dim sAppDatePath As String = GetFolderPath(SpecialFolder.CommonApplicationData)
+    Dim sAppDataPath As String = GetFolderPath(SpecialFolder.CommonApplicationData)
     ' Define a Directory Separator Character
     Dim sDirSep As String = System.IO.Path.DirectorySeparatorChar
     ' Define our File Logging class
-    Dim pLog As New FileLog(sAppDatePath & sDirSep & "Contoso Labs" & sDirSep & "Server.log")
+    Dim pLog As New FileLog(sAppDataPath & sDirSep & "Contoso Labs" & sDirSep & "Server.log")
 
     Public Enum UpgradeType
         Installation

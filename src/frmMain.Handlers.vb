@@ -2,8 +2,8 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     Private Sub cmdAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAbout.Click
-        Dim iVer As String = Application.ProductVersion
-        MsgBox(clsLanguageInterface.GetListItem("27df5168-a895-4837-b0d9-b00f44ea8ce7") & vbCr & "v" & iVer & vbCr & vbCr & "(c) 2004-2006 Fabrikam Software" & vbCr & clsLanguageInterface.GetListItem("71a3a3cc-b17b-4a77-87b7-45fb3f4af31e"), MsgBoxStyle.Information, clsLanguageInterface.GetListItem("18d58cb7-e246-4887-87ec-72e72367828d"))
+        Dim sVer As String = Application.ProductVersion
+        MsgBox(clsLanguageInterface.GetListItem("27df5168-a895-4837-b0d9-b00f44ea8ce7") & vbCr & "v" & sVer & vbCr & vbCr & "(c) 2004-2006 Fabrikam Software" & vbCr & clsLanguageInterface.GetListItem("71a3a3cc-b17b-4a77-87b7-45fb3f4af31e"), MsgBoxStyle.Information, clsLanguageInterface.GetListItem("18d58cb7-e246-4887-87ec-72e72367828d"))
     End Sub
 
     Private Sub cmdAdminLogin_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAdminLogin.Click
@@ -79,7 +79,7 @@ Partial Public Class frmMain
         bBusy = True
         Updates.CheckFile(txtFileName.Text, Updates.UpgradeType.Manual, "")
         bBusy = False
-        AddServerVerionPanel()
+        AddServerVersionPanel()
         UpdateVersionPanel(clsLanguageInterface.GetListItem("3005babf-3f10-4413-a493-f8b73323bb50") & " " & thisVersionAndBuild)
         timer1.Start()
     End Sub
@@ -320,7 +320,7 @@ Partial Public Class frmMain
         'Load Language Information
         If Me.SetupLanguageEngineAndMenus() Then
             'populate text in text boxes
-            initLangaugeValues()
+            initLanguageValues()
             'populate text in messages
             refreshLanguageValues()
             'init some strings
@@ -339,7 +339,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Public Sub initLangaugeValues()
+    Public Sub initLanguageValues()
 
         lblMySQLStatus.Text = clsLanguageInterface.GetListItem("1a78d252-0ac7-44b9-93be-30fe3fd96ae1") ' "(none)"
         lblApacheStatus.Text = clsLanguageInterface.GetListItem("1a78d252-0ac7-44b9-93be-30fe3fd96ae1") ' "(none)"
@@ -419,7 +419,7 @@ Partial Public Class frmMain
         If CurrentLanguageName = vbNullString Then clsLanguageInterface.CurrentLanguageName = "English (United States)"
 
         'Need to setup interface so elements are disabled appropriately
-        If clsLanguageInterface.SetUpEngineInterface() And mLanguageAssignment.SetAllLanuageValues() Then
+        If clsLanguageInterface.SetUpEngineInterface() And mLanguageAssignment.SetAllLanguageValues() Then
             Dim intMax As Integer, intMenu As Integer
             Dim newItem As MenuItem
             Dim newItems() As MenuItem
@@ -485,7 +485,7 @@ Partial Public Class frmMain
 
 
     Public Sub AddProgressBarPanel()
-        ' The progress panel takes the version panel's place; AddServerVerionPanel puts the
+        ' The progress panel takes the version panel's place; AddServerVersionPanel puts the
         ' version panel back afterwards.
         If barStatus.Panels.Contains(pnlVersion) Then barStatus.Panels.RemoveAt(barStatus.Panels.IndexOf(pnlVersion))
         pnlProgress = New dotNetFreak.WinControls.StatusBarPanels.ProgressBarPanel

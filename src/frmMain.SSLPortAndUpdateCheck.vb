@@ -12,7 +12,7 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ' first remove Progress bar from status bar. 
-    Public Sub AddServerVerionPanel()
+    Public Sub AddServerVersionPanel()
         ' The progress panel is removed only if present, so this can run whether or not a progress
         ' bar is showing.
         If barStatus.Panels.Contains(pnlProgress) Then barStatus.Panels.RemoveAt(barStatus.Panels.IndexOf(pnlProgress))
@@ -82,7 +82,7 @@ Partial Public Class frmMain
 
     Private Sub tCheckUpdate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tCheckUpdate.Tick
         ' A new check thread starts only while the flag is False.
-        If bCheciking = False Then
+        If bChecking = False Then
             Dim thCheck As System.Threading.Thread
             thCheck = New System.Threading.Thread(AddressOf CheckForUpdates)
             thCheck.Name = "Timer Check"
@@ -95,7 +95,7 @@ Partial Public Class frmMain
     Private Sub CheckForUpdates()
         ' The flag is reset only when the user declines or nothing is found. After the updater or
         ' download path it stays True, so later ticks start no new check.
-        bCheciking = True
+        bChecking = True
 
         Dim sProductCode As String = QueryValue(RegistryHive.LocalMachine, "Software\Plexus\Products\" & strProductCode, "ProductCode")
         Dim sTUPD As String = QueryValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\" & strProductCode, "TUPD")
@@ -114,7 +114,7 @@ Partial Public Class frmMain
                 ' as single arguments.
                 mainForm.Invoke(New MethodInvoker(Sub() mainForm.RunUpdater("/c """ & sProductCode & """" & " /a " & """" & Application.ExecutablePath & """")))
             Else 'the user does not want to do the upgrade.
-                bCheciking = False
+                bChecking = False
             End If
         ElseIf oUpdateCheck.CheckForMessage(sTUPD) Then
             sMessage = GetListItem("440c2080-11d1-47ee-bde3-a65f5ee9fa1f")
@@ -139,11 +139,11 @@ Partial Public Class frmMain
                     SetKeyValue(RegistryHive.LocalMachine, "Software\Plexus\TUPDs\" & strProductCode, "TUPD", oUpdateCheck.MessageTitle)
                 End If
             Else 'the user does not want to message check
-                bCheciking = False
+                bChecking = False
             End If
         Else ' if other case as if a check is called and nothing returned
             ' Just ignore
-            bCheciking = False
+            bChecking = False
             Exit Sub
         End If
     End Sub

@@ -33,7 +33,7 @@ Partial Public Class frmMain
     Public strBaseURL As String
     Public pnlProgress As dotNetFreak.WinControls.StatusBarPanels.ProgressBarPanel
     Public pnlVersion As dotNetFreak.WinControls.StatusBarPanels.LabelPanel
-    Public bCheciking As Boolean = False
+    Public bChecking As Boolean = False
 
 #Region " Windows Form Designer generated code "
 

@@ -7,7 +7,7 @@ Module mLanguageAssignment
     ''' Returns False when the load reports failure or anything throws. Form items are set only
     ''' after a successful load.
     ''' </summary>
-    Public Function SetAllLanuageValues() As Boolean
+    Public Function SetAllLanguageValues() As Boolean
         Dim blnSuccess As Boolean = True
 
         Try
@@ -41,7 +41,7 @@ Module mLanguageAssignment
 
             clsLanguageInterface.ChangeLanguage(strLanguageID, strCountryID)
 
-            blnSuccess = SetAllLanuageValues()
+            blnSuccess = SetAllLanguageValues()
         Catch ex As Exception
             blnSuccess = False
         End Try

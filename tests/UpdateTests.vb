@@ -162,7 +162,7 @@ Public Class UpdateTests
             Dim text As String = AnswerBox(Sub()
                                                If start = "getServerVersions" Then CymeVio.General.getServerVersions() Else GetType(CymeVio.frmMain).GetMethod(start, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
                                                For i As Integer = 1 To 100
-                                                   If BoxThread IsNot Nothing And Not f.bCheciking Then Exit For
+                                                   If BoxThread IsNot Nothing And Not f.bChecking Then Exit For
                                                    Thread.Sleep(100)
                                                    Windows.Forms.Application.DoEvents()
                                                Next
@@ -178,7 +178,7 @@ Public Class UpdateTests
     Public Sub StartupCheckFindingNothingLeavesTheTimerCheckFree()
         Dim f As CymeVio.frmMain = MainForm()
         CymeVio.General.checkForLatestVersion()
-        Assert.False(f.bCheciking)
+        Assert.False(f.bChecking)
     End Sub
 
     <Fact>
