@@ -297,9 +297,8 @@ ErrorHandler:
 
         sArgs = Command()
 
-        Dim sSeperator As String = " "
         ' With no arguments the array holds one empty string, so index 0 is always present.
-        aryArgs = sArgs.Split(sSeperator.ToCharArray)
+        aryArgs = sArgs.Split(" "c)
         ' The runtime's own list keeps a quoted path that contains spaces in one piece.
         If sArgs.Length > 0 Then aryArgs = Environment.GetCommandLineArgs().Skip(1).ToArray()
 

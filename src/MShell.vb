@@ -44,7 +44,6 @@ Module mShell
     Public Function FindDefaultApplication(ByRef FileName As String, _
                             ByRef FilePath As String) As String
 
-        Dim lngReturnCode As Integer
         Dim lngSuccess As Integer
         Dim strResult As String
 
@@ -57,15 +56,7 @@ Module mShell
 
         lngSuccess = FindExecutable(FileName, FilePath, strResult)
 
-        'In C the FindExecutable API returned an integer with the
-        'application's ID value - That value is now passed in
-        'lngSuccess. To retain the function of the return code, the
-        'lngReturnCode variable has been inserted to hold the
-        'return code passed into lngSuccess.
-
-        lngReturnCode = lngSuccess
-
-        If lngReturnCode >= ERROR_FILE_SUCCESS Then
+        If lngSuccess >= ERROR_FILE_SUCCESS Then
             ' The path ends at the first Chr(0). If none is found, the function returns Nothing
             ' rather than "".
             lngSuccess = InStr(strResult, Chr(0))

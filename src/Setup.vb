@@ -55,7 +55,6 @@ Public Class Setup
 
         'Create the new my.ini to the mysql directory
         Dim sw As StreamWriter
-        Dim strWinDir As String = Environ("windir")
         sw = New StreamWriter(sBasePath & "\mysql\my.ini")
         sw.Write(sIn)
         sw.Close()
@@ -154,10 +153,10 @@ Public Class Setup
                 ' Everything after "USE " becomes the database. For example, "USE obvarix100"
                 ' gives "obvarix100". The check is case-sensitive, so "use" is sent as a
                 ' statement.
-                dConnection.Database = strLines(i).Trim.Substring(4, strLines(i).Trim.Substring(4).Length)
+                dConnection.Database = strLines(i).Trim.Substring(4)
             Else
                 'Execute the statement
-                If dConnection.ExecuteNonQuery(strLines(i).Trim.Substring(0, strLines(i).Trim.Length)) = -1 Then
+                If dConnection.ExecuteNonQuery(strLines(i).Trim) = -1 Then
 
                     MsgBox(Err())
 

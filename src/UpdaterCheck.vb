@@ -13,12 +13,9 @@ Public Class UpdaterCheck
 
 
     Public Function CheckForUpdate() As Boolean
-        Dim w As Integer
-
         oService.ProductCode = _sProductCode
-        w = oService.CheckForUpdate()
 
-        If w > 0 Then
+        If oService.CheckForUpdate() > 0 Then
             Return True
         Else
             Return False
@@ -26,17 +23,15 @@ Public Class UpdaterCheck
     End Function
 
     Public Function CheckForMessage(ByVal RegistryValue As String) As Boolean
-        Dim w As Integer
         Dim rv() As String
 
         CheckForMessage = False
         oService.ProductCode = _sProductCode
-        w = oService.CheckForMessages()
 
-        If w > 0 Then
+        If oService.CheckForMessages() > 0 Then
             If RegistryValue = Nothing Then RegistryValue = "tupd 01/01/2006 0"
-            rv = RegistryValue.Split(New Char() {CType(" ", Char)})
-            Dim av() As String = oService.UpdateTitle(0).Split(New Char() {CType(" ", Char)})
+            rv = RegistryValue.Split(New Char() {" "c})
+            Dim av() As String = oService.UpdateTitle(0).Split(New Char() {" "c})
             Dim ci As New System.Globalization.CultureInfo("en-CA")
             If Convert.ToDateTime(rv(1), ci) < Convert.ToDateTime(av(1), ci) Then
                 CheckForMessage = True
@@ -55,9 +50,7 @@ Public Class UpdaterCheck
     End Function
 
     Public Function MessageTitle() As String
-        Dim av As String
-        av = oService.UpdateTitle(0)
-        Return av
+        Return oService.UpdateTitle(0)
     End Function
 
 

@@ -352,7 +352,7 @@ Partial Public Class frmMain
         Me.lblInstall.Text = clsLanguageInterface.GetListItem("cbdfdb6a-edec-44aa-99c1-951d9f989435") ' Install Location:
         ' Recomputed after the caption changes, keeping the path 10 pixels to the right of the
         ' label.
-        Me.lblAppPath.Left = CInt(Me.lblInstall.Left + Me.lblInstall.Width) + 10
+        Me.lblAppPath.Left = Me.lblInstall.Left + Me.lblInstall.Width + 10
         Me.frameMySQL.Text = clsLanguageInterface.GetListItem("ae43f475-1e4e-47cb-a3ba-5e6d5c821547") '"MySQL Database"
         Me.frameApache.Text = clsLanguageInterface.GetListItem("6b50e8a5-a06d-40f2-8adf-1899115dac47") '"Apache Web Server"
         Me.cmdMySQLStart.Text = clsLanguageInterface.GetListItem("aae91514-c7cc-470e-8ff1-ff6c3bed6372") ' "Start"

@@ -76,8 +76,6 @@ Partial Public Class frmMain
 
     'CHECK FOR UPDATE 
     Private Sub Image1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Image1.Click
-        Dim selectedPictureBox As PictureBox = CType(sender, PictureBox)
-        Dim mouseInFormPos As Point = Cursor.Position
     End Sub
 
     Private Sub tCheckUpdate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tCheckUpdate.Tick
@@ -106,7 +104,7 @@ Partial Public Class frmMain
             sMessage = GetListItem("440c2080-11d1-47ee-bde3-a65f5ee9fa1f")
             ' This runs on the check thread: the prompts, the updater, the timer and the download
             ' window run on the main window's own thread.
-            Dim result As DialogResult = CType(mainForm.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show(mainForm, CStr(sMessage), GetListItem("abd0fd74-a0df-4b40-a3d3-4ae94bc3d6d6"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, _
+            Dim result As DialogResult = CType(mainForm.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show(mainForm, sMessage, GetListItem("abd0fd74-a0df-4b40-a3d3-4ae94bc3d6d6"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, _
                 MessageBoxDefaultButton.Button1))), DialogResult)
 
             If result = DialogResult.Yes Then
@@ -118,7 +116,7 @@ Partial Public Class frmMain
             End If
         ElseIf oUpdateCheck.CheckForMessage(sTUPD) Then
             sMessage = GetListItem("440c2080-11d1-47ee-bde3-a65f5ee9fa1f")
-            Dim result As DialogResult = CType(mainForm.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show(mainForm, CStr(sMessage), GetListItem("fec5bac2-e997-4b1e-826a-86a661537460"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning))), DialogResult)
+            Dim result As DialogResult = CType(mainForm.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show(mainForm, sMessage, GetListItem("fec5bac2-e997-4b1e-826a-86a661537460"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning))), DialogResult)
             If result = DialogResult.Yes Then
                 ' Checks for an update again before falling back to the notice download.
                 If oUpdateCheck.CheckForUpdate Then
